@@ -259,10 +259,10 @@ Partial Class DisplaySystem_TVRadiologyEquipmentMapping
             Select Case paramData("Type")
                 Case "Doctor"
                     Dim _TVDisplaySystemBLL As New TVDisplaySystemBLL
-                    ' The filter is upper-cased and its single quotes are doubled before it goes
-                    ' to the search. For example, "o'neil" becomes "O''NEIL". Highlighting still
-                    ' uses the raw filter.
-                    _dt = _TVDisplaySystemBLL.GetDoctorsListByType(paramData("ClinicId"), paramData("SelId").Trim(), paramData("sFilter").ToUpper().Replace("'", "''"))
+                    ' The filter is upper-cased before it goes to the search, which takes it as a
+                    ' parameter. For example, "o'neil" becomes "O'NEIL". Highlighting still uses
+                    ' the raw filter.
+                    _dt = _TVDisplaySystemBLL.GetDoctorsListByType(paramData("ClinicId"), paramData("SelId").Trim(), paramData("sFilter").ToUpper())
                     If _dt.Rows.Count > 0 Then
                         strHTML.AppendLine("<Ul>")
                         For Each dr As DataRow In _dt.Rows
@@ -276,7 +276,7 @@ Partial Class DisplaySystem_TVRadiologyEquipmentMapping
                     End If
                 Case "Room"
                     Dim _TVDisplaySystemBLL As New TVDisplaySystemBLL
-                    _dt = _TVDisplaySystemBLL.GetTVConsultingRoomsforSearch(paramData("ClinicId"), paramData("sFilter").ToUpper().Replace("'", "''"), paramData("SelId").Trim(), "DO")
+                    _dt = _TVDisplaySystemBLL.GetTVConsultingRoomsforSearch(paramData("ClinicId"), paramData("sFilter").ToUpper(), paramData("SelId").Trim(), "DO")
                     ' CopyToDataTable throws on an empty row set, so the count is checked first.
                     ' Only rooms with TRC_TYPE 'DRC' are offered.
                     If _dt.Select("TRC_TYPE='DRC'").Count > 0 Then
