@@ -13,25 +13,13 @@ Public Class BusinessRulesTests
     Public Sub New()
         Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
         Directory.CreateDirectory(folder)
-        AppDomain.CurrentDomain.SetData("DataDirectory", folder)
+        UseFolder(folder)
         Execute(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "schema.sql")) &
             "INSERT INTO HOSPITAL VALUES ('H1', 'City Hospital', 1);" &
             "INSERT INTO CLINIC VALUES ('C1', 'Clinic One'), ('C2', 'Clinic Two');" &
             "INSERT INTO USER_CLINIC VALUES ('U1', 'C1'), ('U1', 'C2'), ('U2', 'C2');" &
             "INSERT INTO DOCTOR VALUES ('D1', 'Dr O''Neil', 'C1'), ('D2', 'Dr Smith', 'C1'), ('D3', 'Dr Oneida', 'C2');" &
             "INSERT INTO TV_ROOM VALUES (1, 'Room 1', 'DRC', 'C1'), (2, 'Lab Room', 'LAB', 'C1'), (3, 'Room 3', 'DRC', 'C2');")
-    End Sub
-
-    Private Shared Sub Execute(ByVal sql As String)
-        Dim setting = Configuration.ConfigurationManager.ConnectionStrings("TVDisplay")
-        Using connection As DbConnection = DbProviderFactories.GetFactory(setting.ProviderName).CreateConnection()
-            connection.ConnectionString = setting.ConnectionString
-            connection.Open()
-            Using command As DbCommand = connection.CreateCommand()
-                command.CommandText = sql
-                command.ExecuteNonQuery()
-            End Using
-        End Using
     End Sub
 
     Private Function Save(ByVal tmnSlNo As Integer, ByVal clinic As String, ByVal room As Integer, ByVal doctor As String) As String
