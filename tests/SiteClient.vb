@@ -108,9 +108,10 @@ Public Class SiteClient
         Return Regex.Matches(tag, "(\w+)=""([^""]*)""").Cast(Of Match).ToDictionary(Function(m) m.Groups(1).Value, Function(m) m.Groups(2).Value)
     End Function
 
-    ''' <summary>The clinic list's values, the selected one marked with *.</summary>
+    ''' <summary>The clinic list's values, the selected one marked with *; "locked" when the server disabled it.</summary>
     Public Function ClinicList() As String
         Dim tag As Match = Regex.Match(Html, "<select ([^>]*)>(.*?)</select>", RegexOptions.Singleline)
-        Return String.Join(",", Regex.Matches(tag.Groups(2).Value, "<option (selected=""selected"" )?value=""([^""]*)""").Cast(Of Match).Select(Function(m) If(m.Groups(1).Success, "*", "") & m.Groups(2).Value))
+        Return String.Join(",", Regex.Matches(tag.Groups(2).Value, "<option (selected=""selected"" )?value=""([^""]*)""").Cast(Of Match).Select(Function(m) If(m.Groups(1).Success, "*", "") & m.Groups(2).Value)) &
+            If(tag.Groups(1).Value.Contains("aspNetDisabled"), " locked", "")
     End Function
 End Class
