@@ -14,7 +14,7 @@ db=src/App_Data/TVDisplay.db
 
 install() {
     local missing="" pair
-    for pair in mono:mono-complete fastcgi-mono-server4:mono-fastcgi-server4 nginx:nginx-light sqlite3:sqlite3; do
+    for pair in mono:mono-complete fastcgi-mono-server4:mono-fastcgi-server4 nginx:nginx-light sqlite3:sqlite3 curl:curl; do
         command -v "${pair%%:*}" > /dev/null || missing="$missing ${pair#*:}"
     done
     if [ -n "$missing" ]; then
