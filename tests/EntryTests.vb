@@ -12,8 +12,8 @@ Public Class EntryTests
     End Sub
 
     Private Function SignInWithMapping(ByVal userCode As String, ByVal clinic As String, ByVal room As Integer, ByVal doctor As String) As SiteClient
-        Execute("DELETE FROM TV_ROOM_MAPPING WHERE MH_CODE = '" & clinic & "';" &
-            If(doctor = "", "", "INSERT INTO TV_ROOM_MAPPING (MH_CODE, TRN_SLNO, DO_CODE, TMN_TYPE) VALUES ('" & clinic & "', " & room & ", '" & doctor & "', 'DOC');"))
+        Execute("DELETE FROM TV_ROOM_MAPPING WHERE MH_CODE = @p0;" &
+            If(doctor = "", "", "INSERT INTO TV_ROOM_MAPPING (MH_CODE, TRN_SLNO, DO_CODE, TMN_TYPE) VALUES (@p0, @p1, @p2, 'DOC');"), clinic, room, doctor)
         Return New SiteClient(userCode, clinic)
     End Function
 
