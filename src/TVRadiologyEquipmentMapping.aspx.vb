@@ -33,14 +33,14 @@ Partial Class DisplaySystem_TVRadiologyEquipmentMapping
         Try
 
             Dim dtCapacity As DataTable = _TVDisplaySystemBLL.GetDisplayDoctorMapping(Session("HoCode"), "", "")
-            If IsNothing(dtCapacity) = True Or dtCapacity.Rows.Count <= 0 Then
+            If IsNothing(dtCapacity) = True OrElse dtCapacity.Rows.Count <= 0 Then
                 DivView.Visible = True
                 divAdd.Visible = True
                 DivNoContent.Visible = True
                 RptView.DataSource = Nothing
                 RptView.DataBind()
             End If
-            If (IsNothing(dtCapacity) = False And dtCapacity.Rows.Count > 0) Then
+            If (IsNothing(dtCapacity) = False AndAlso dtCapacity.Rows.Count > 0) Then
                 DivView.Visible = True
                 DivNoContent.Visible = False
                 RptView.DataSource = dtCapacity
@@ -171,7 +171,7 @@ Partial Class DisplaySystem_TVRadiologyEquipmentMapping
                 divBackground.Visible = True
                 Dim DtDr As DataTable = _TVDisplaySystemBLL.GetDisplayDoctorMapping(Session("HoCode"), e.CommandArgument.ToString(), "")
 
-                If (IsNothing(DtDr) = False And DtDr.Rows.Count > 0) Then
+                If (IsNothing(DtDr) = False AndAlso DtDr.Rows.Count > 0) Then
                     ' The clinic list is bound before its SelectedValue is set from the row, so
                     ' the value has an item to match.
                     FillClinic()
@@ -251,7 +251,7 @@ Partial Class DisplaySystem_TVRadiologyEquipmentMapping
             ' search results.
             If IsNothing(System.Web.HttpContext.Current.Session("HoCode")) = True Then
                 strHTML.AppendLine("<Ul>")
-                strHTML.AppendLine("<li><a><span style='color:red'>Session expired</span></a><li>")
+                strHTML.AppendLine("<li><a><span style='color:red'>Session expired</span></a></li>")
                 strHTML.AppendLine("</Ul>")
                 Dim ex As String = strHTML.ToString()
                 Return ex
@@ -268,10 +268,10 @@ Partial Class DisplaySystem_TVRadiologyEquipmentMapping
                         For Each dr As DataRow In _dt.Rows
                             strHTML.AppendLine("<li><a href=""javascript:void(0)"" onclick=""javascript:InsertDoctor('" & ScriptArgument(dr("DOC_NAME")) & "','" & ScriptArgument(dr("DO_CODE")) & "');"">" & HighlightMatch(dr("DOC_NAME").ToString, paramData("sFilter").ToString) & "</a></li>")
                         Next
-                        strHTML.AppendLine("<Ul>")
+                        strHTML.AppendLine("</Ul>")
                     Else
                         strHTML.AppendLine("<Ul>")
-                        strHTML.AppendLine("<li><a><span style='color:red'>No Doctor Found</span></a><li>")
+                        strHTML.AppendLine("<li><a><span style='color:red'>No Doctor Found</span></a></li>")
                         strHTML.AppendLine("</Ul>")
                     End If
                 Case "Room"
@@ -286,16 +286,16 @@ Partial Class DisplaySystem_TVRadiologyEquipmentMapping
                             For Each dr As DataRow In _dtRoom.Rows
                                 strHTML.AppendLine("<li><a href=""javascript:void(0)"" onclick=""javascript:InsertRooms('" & ScriptArgument(dr("TRC_DISPLAYNAME")) & "','" & ScriptArgument(dr("TRN_SLNO")) & "');"">" & HighlightMatch(dr("TRC_DISPLAYNAME").ToString, paramData("sFilter").ToString) & "</a></li>")
                             Next
-                            strHTML.AppendLine("<Ul>")
+                            strHTML.AppendLine("</Ul>")
                         Else
                             strHTML.AppendLine("<Ul>")
-                            strHTML.AppendLine("<li><a><span style='color:red'>No Room Found</span></a><li>")
-                            strHTML.AppendLine("<Ul>")
+                            strHTML.AppendLine("<li><a><span style='color:red'>No Room Found</span></a></li>")
+                            strHTML.AppendLine("</Ul>")
                         End If
                     Else
                         strHTML.AppendLine("<Ul>")
-                        strHTML.AppendLine("<li><a><span style='color:red'>No Room Found</span></a><li>")
-                        strHTML.AppendLine("<Ul>")
+                        strHTML.AppendLine("<li><a><span style='color:red'>No Room Found</span></a></li>")
+                        strHTML.AppendLine("</Ul>")
                     End If
             End Select
             Return strHTML.ToString
