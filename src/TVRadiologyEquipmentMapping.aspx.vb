@@ -32,18 +32,18 @@ Partial Class DisplaySystem_TVRadiologyEquipmentMapping
     Public Sub FillRepeater()
         Try
 
-            Dim dtCapacity As DataTable = _TVDisplaySystemBLL.GetDisplayDoctorMapping(Session("HoCode"), "", "")
-            If IsNothing(dtCapacity) = True OrElse dtCapacity.Rows.Count <= 0 Then
+            Dim dtMapping As DataTable = _TVDisplaySystemBLL.GetDisplayDoctorMapping(Session("HoCode"), "", "")
+            If IsNothing(dtMapping) = True OrElse dtMapping.Rows.Count <= 0 Then
                 DivView.Visible = True
                 divAdd.Visible = True
                 DivNoContent.Visible = True
                 RptView.DataSource = Nothing
                 RptView.DataBind()
             End If
-            If (IsNothing(dtCapacity) = False AndAlso dtCapacity.Rows.Count > 0) Then
+            If (IsNothing(dtMapping) = False AndAlso dtMapping.Rows.Count > 0) Then
                 DivView.Visible = True
                 DivNoContent.Visible = False
-                RptView.DataSource = dtCapacity
+                RptView.DataSource = dtMapping
                 RptView.DataBind()
             End If
         Catch ex As Exception
