@@ -239,9 +239,6 @@ Partial Class DisplaySystem_TVRadiologyEquipmentMapping
     ''' </summary>
     <System.Web.Services.WebMethod()> _
     Public Shared Function LoadAjax(ByVal paramData As Dictionary(Of String, String)) As String
-        Dim _PAssBll As New PAssessmentBLL
-        Dim _InvBll As New InvestigationBLL
-        Dim _InsBll As New InsuranceBLL
         Dim _dt As New DataTable
         Dim strHTML As New System.Text.StringBuilder
 

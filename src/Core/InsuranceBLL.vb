@@ -1,4 +1,0 @@
-Namespace Cylaza.Mediware.CAS.Core
-    Public Class InsuranceBLL
-    End Class
-End Namespace
