@@ -250,8 +250,7 @@ Partial Class DisplaySystem_TVRadiologyEquipmentMapping
                 strHTML.AppendLine("<Ul>")
                 strHTML.AppendLine("<li><a><span style='color:red'>Session expired</span></a></li>")
                 strHTML.AppendLine("</Ul>")
-                Dim ex As String = strHTML.ToString()
-                Return ex
+                Return strHTML.ToString()
             End If
             Select Case paramData("Type")
                 Case "Doctor"
@@ -263,7 +262,7 @@ Partial Class DisplaySystem_TVRadiologyEquipmentMapping
                     If _dt.Rows.Count > 0 Then
                         strHTML.AppendLine("<Ul>")
                         For Each dr As DataRow In _dt.Rows
-                            strHTML.AppendLine("<li><a href=""javascript:void(0)"" onclick=""javascript:InsertDoctor('" & ScriptArgument(dr("DOC_NAME")) & "','" & ScriptArgument(dr("DO_CODE")) & "');"">" & HighlightMatch(dr("DOC_NAME").ToString, paramData("sFilter").ToString) & "</a></li>")
+                            strHTML.AppendLine("<li><a href=""javascript:void(0)"" onclick=""javascript:InsertDoctor('" & ScriptArgument(dr("DOC_NAME")) & "','" & ScriptArgument(dr("DO_CODE")) & "');"">" & HighlightMatch(dr("DOC_NAME").ToString, paramData("sFilter")) & "</a></li>")
                         Next
                         strHTML.AppendLine("</Ul>")
                     Else
@@ -281,7 +280,7 @@ Partial Class DisplaySystem_TVRadiologyEquipmentMapping
                         If _dtRoom.Rows.Count > 0 Then
                             strHTML.AppendLine("<Ul>")
                             For Each dr As DataRow In _dtRoom.Rows
-                                strHTML.AppendLine("<li><a href=""javascript:void(0)"" onclick=""javascript:InsertRooms('" & ScriptArgument(dr("TRC_DISPLAYNAME")) & "','" & ScriptArgument(dr("TRN_SLNO")) & "');"">" & HighlightMatch(dr("TRC_DISPLAYNAME").ToString, paramData("sFilter").ToString) & "</a></li>")
+                                strHTML.AppendLine("<li><a href=""javascript:void(0)"" onclick=""javascript:InsertRooms('" & ScriptArgument(dr("TRC_DISPLAYNAME")) & "','" & ScriptArgument(dr("TRN_SLNO")) & "');"">" & HighlightMatch(dr("TRC_DISPLAYNAME").ToString, paramData("sFilter")) & "</a></li>")
                             Next
                             strHTML.AppendLine("</Ul>")
                         Else
